@@ -8,6 +8,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class insurance_surgerydetailsviewtoapprove_aspx
         Inherits Global.NS_DischargeRequest
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object
@@ -565,7 +566,7 @@ Namespace ASP
             Dim ctrl As New HtmlGenericControl("div")
             divSmSPop = ctrl
             ctrl.ID = "divSmSPop"
-            DirectCast(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;   cursor: pointer; display: block; background-color:white; ")
+            DirectCast(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;   cursor: pointer; background-color:white; ")
             Dim parser As IParserAccessor = ctrl
             ' This chunk starts at 859, where the mail popup's last chunk ended (581 + 278), and
             ' runs for 317 characters.
