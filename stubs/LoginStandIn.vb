@@ -20,11 +20,15 @@ Public Class LoginStandIn
             Dim Db As New ClassDbFunctions
             If Db.GetDataTable("SELECT US_CODE FROM USERS WHERE US_CODE = @p0", usCode).Rows.Count > 0 Then
                 context.Session("UsCode") = usCode
-                context.Response.Redirect(If(returnUrl.StartsWith("/"), returnUrl, "~/"), False)
-                Return
+                If returnUrl.StartsWith("/") Then
+                    context.Response.Redirect(returnUrl, False)
+                    Return
+                End If
+                message = "<p>Signed in as " & HttpUtility.HtmlEncode(usCode) & ".</p>"
+            Else
+                context.Response.StatusCode = 403
+                message = "<p>Unknown user code.</p>"
             End If
-            context.Response.StatusCode = 403
-            message = "<p>Unknown user code.</p>"
         End If
         context.Response.ContentType = "text/html"
         context.Response.Write("<!DOCTYPE html><html><head><title>Sign in</title></head><body>" & message &
