@@ -1140,7 +1140,7 @@ Public Class NS_DischargeRequest
                 Else
 
 
-                    result2 = bllChart.SaveFilePath(slno, "S", "IP", ptno, "A", flag, "")
+                    result2 = bllChart.SaveFilePath(slno, IIf(ptyp = "R", "T", "S"), "IP", ptno, "A", flag, "")
                     If Not result2 Then
                         icount = icount + 1
                         div = "A"
