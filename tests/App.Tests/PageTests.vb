@@ -34,7 +34,7 @@ Public Class PageTests
                           "selected=""selected"" value=""R""", "Asha Insurance&nbsp;Asked", "Need the CT report"}
             Assert.Contains(expected, html)
         Next
-        Assert.DoesNotContain("disabled=""disabled"" />&nbsp;Send", html)
+        Assert.DoesNotContain("class=""aspNetDisabled BlueRoundBox""", html)
     End Sub
 
     <Fact>
@@ -47,17 +47,16 @@ Public Class PageTests
     End Sub
 
     <Theory>
-    <InlineData("N", "A", "", "Please enter approval code.")>
-    <InlineData("N", "A", "01/01/2020", "Approval date cannot be less than current date.")>
-    <InlineData("N", "A", "-", "Please enter approval date.")>
-    <InlineData("Q", "A", "", "Please enter external query reply for corresponding external query ask")>
-    <InlineData("Q", "R", "", "Please enter external query reply for corresponding external query ask")>
-    <InlineData("Q", "Q", "", "Please change the status")>
-    Public Sub Decision_RefusedWithWarning(ByVal status As String, ByVal chosen As String, ByVal appDate As String, ByVal warning As String)
+    <InlineData("N", "A", "", "today", "Please enter approval code.")>
+    <InlineData("N", "A", "AP-1", "", "Please enter approval date.")>
+    <InlineData("N", "A", "AP-1", "01/01/2020", "Approval date cannot be less than current date.")>
+    <InlineData("Q", "A", "AP-1", "today", "Please enter external query reply for corresponding external query ask")>
+    <InlineData("Q", "R", "", "", "Please enter external query reply for corresponding external query ask")>
+    <InlineData("Q", "Q", "", "", "Please change the status")>
+    Public Sub Decision_RefusedWithWarning(ByVal status As String, ByVal chosen As String, ByVal code As String, ByVal appDate As String, ByVal warning As String)
         Dim page As New Site()
         page.Open(Request1 & status)
-        Dim html = page.PostBack(Site.Fields("op_Status", chosen, "txtApprovalCode", If(appDate = "", "", "AP-1"), "txtAppDate", If(appDate = "" Or appDate = "-", If(appDate = "", Today, ""), appDate),
-                                             "txt_queryasked", "Again?", "btSave", "Save"))
+        Dim html = page.PostBack(Site.Fields("op_Status", chosen, "txtApprovalCode", code, "txtAppDate", If(appDate = "today", Today, appDate), "txt_queryasked", "Again?", "btSave", "Save"))
         Assert.Contains("ShowError('Warning','" & warning, html)
         Assert.False(Saved(html))
         Assert.Equal({"N"}, Site.Rows("SELECT INS_STATUS FROM SURGERY_REQUEST WHERE SLNO = 1"))
