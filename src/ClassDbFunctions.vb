@@ -7,7 +7,7 @@ Imports Mono.Data.Sqlite
 ''' </summary>
 Public Class ClassDbFunctions
 
-    Public Function GetConnection() As SqliteConnection
+    Private Function GetConnection() As SqliteConnection
         Dim con As New SqliteConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString)
         con.Open()
         Return con

@@ -35,25 +35,25 @@ Public Class Site
         Exec(String.Join(";", tables.Select(Function(t) "DELETE FROM " & t)) & ";" & File.ReadAllText(Path.Combine(RepoDir, "stubs", "seed.sql")))
     End Sub
 
+    Private Shared Function OpenDatabase() As SqliteConnection
+        Dim con As New SqliteConnection("Data Source=" & Path.Combine(RepoDir, "src", "App_Data", "cas.db"))
+        con.Open()
+        Return con
+    End Function
+
     Public Shared Function Exec(ByVal sql As String) As Integer
-        Using con As New SqliteConnection("Data Source=" & Path.Combine(RepoDir, "src", "App_Data", "cas.db"))
-            con.Open()
-            Using cmd As New SqliteCommand(sql, con)
-                Return cmd.ExecuteNonQuery()
-            End Using
+        Using con = OpenDatabase(), cmd As New SqliteCommand(sql, con)
+            Return cmd.ExecuteNonQuery()
         End Using
     End Function
 
     ''' <summary>The first column of the query's rows, as text ("" for NULL).</summary>
     Public Shared Function Rows(ByVal sql As String) As List(Of String)
         Dim list As New List(Of String)
-        Using con As New SqliteConnection("Data Source=" & Path.Combine(RepoDir, "src", "App_Data", "cas.db"))
-            con.Open()
-            Using cmd As New SqliteCommand(sql, con), reader = cmd.ExecuteReader()
-                While reader.Read()
-                    list.Add(If(reader.IsDBNull(0), "", reader(0).ToString()))
-                End While
-            End Using
+        Using con = OpenDatabase(), cmd As New SqliteCommand(sql, con), reader = cmd.ExecuteReader()
+            While reader.Read()
+                list.Add(If(reader.IsDBNull(0), "", reader(0).ToString()))
+            End While
         End Using
         Return list
     End Function
