@@ -140,7 +140,7 @@ Public Class NS_DischargeRequest
                                 hidtxtBoby.Value = Me.ViewState("msgContentSur")
                             End If
                             If dtDato.Rows.Count > 0 Then
-                                If Not IsDBNull(dtDato.Rows(0)("SHAREDPATH")) Then
+                                If Not IsDBNull(dtDato.Rows(0)("SHAREDPATH")) AndAlso txt_fileupload.HasFile Then
                                     txt_fileupload.SaveAs(dtDato.Rows(0)("SHAREDPATH").ToString() & "/" & Me.ViewState("Weburl"))
                                 End If
                             End If
@@ -246,7 +246,7 @@ Public Class NS_DischargeRequest
                         hidtxtBoby.Value = Me.ViewState("msgContentSur")
                     End If
                     If dtSMS.Rows.Count > 0 Then
-                        If Not IsDBNull(dtSMS.Rows(0)("SHAREDPATH")) Then
+                        If Not IsDBNull(dtSMS.Rows(0)("SHAREDPATH")) AndAlso txt_fileupload.HasFile Then
                             txt_fileupload.SaveAs(dtSMS.Rows(0)("SHAREDPATH").ToString() & "/" & Me.ViewState("Weburl"))
                         End If
                     End If
@@ -271,7 +271,7 @@ Public Class NS_DischargeRequest
                 End If
             ElseIf op_Status.Value = "I" Or op_Status.Value = "E" Or op_Status.Value = "Q" Or op_Status.Value = "D" Or op_Status.Value = "W" Then
                 If hdnPreReqStatus.Value <> op_Status.Value Then
-                    If op_Status.Value = "Q" Then
+                    If op_Status.Value = "Q" Or op_Status.Value = "I" Then
                         If txt_queryasked.Value = "" Then
                             RunScript("ShowError('Warning','Please enter external query to ask');LoadQuery();", False)
                             txt_queryasked.Focus()
@@ -285,7 +285,7 @@ Public Class NS_DischargeRequest
                             End If
 
                         End If
-                    ElseIf op_Status.Value = "D" Then
+                    ElseIf op_Status.Value = "D" Or op_Status.Value = "E" Then
                         If txt_queryreplied.Value = "" Then
                             RunScript("ShowError('Warning','Please enter external query to reply');LoadQuery();", False)
                             txt_queryreplied.Focus()
@@ -327,6 +327,7 @@ Public Class NS_DischargeRequest
         Catch ex As Exception
             Dim GF As New GenFunction
             GF.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Failed to save.');LoadQuery();", False)
         End Try
     End Sub
     Protected Sub btn_upload_Click(sender As Object, e As System.EventArgs) Handles btn_upload.Click
@@ -772,10 +773,14 @@ Public Class NS_DischargeRequest
 
                     request.ContentLength = fileContents.Length
                     Dim requestStream As Stream = request.GetRequestStream()
-                    requestStream.Write(fileContents, 0, fileContents.Length)
-                    requestStream.Close()
+                    Try
+                        requestStream.Write(fileContents, 0, fileContents.Length)
+                    Finally
+                        requestStream.Close()
+                    End Try
 
                     Dim response As FtpWebResponse = request.GetResponse()
+                    response.Close()
                     Dim Weburl1 As String
                     If IsDBNull(Weburl.Rows(0)(0)) Then
                         Throw New Exception("Feild HOC_WEB_IMAGEPATH in hospital table is empty")
@@ -837,10 +842,10 @@ Public Class NS_DischargeRequest
             response.Close()
         Catch ex As WebException
             Dim response = DirectCast(ex.Response, FtpWebResponse)
-            If response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
+            If response IsNot Nothing AndAlso response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
                 Return True
             End If
-            response.Close()
+            If response IsNot Nothing Then response.Close()
             Dim GF2 As New GenFunction
             GF2.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & _
                             " , Exception: " & ex.Message & " Exception Path : " & _
@@ -1034,7 +1039,7 @@ Public Class NS_DischargeRequest
                 hidtxtBoby.Value = Me.ViewState("msgContentSur")
             End If
             If dtSMS.Rows.Count > 0 Then
-                If Not IsDBNull(dtSMS.Rows(0)("SHAREDPATH")) Then
+                If Not IsDBNull(dtSMS.Rows(0)("SHAREDPATH")) AndAlso txt_fileupload.HasFile Then
                     txt_fileupload.SaveAs(dtSMS.Rows(0)("SHAREDPATH").ToString() & "/" & Me.ViewState("Weburl"))
                 End If
             End If

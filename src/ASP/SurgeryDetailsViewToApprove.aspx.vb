@@ -1120,7 +1120,7 @@ Namespace ASP
             __w.Write("' + '&DoCode=' + '")
             __w.Write(HttpUtility.JavaScriptStringEncode(Request("DoCode")))
             __w.Write("' + '&AdmitDate=' + '")
-            __w.Write(HttpUtility.JavaScriptStringEncode(Request("DoCode")))
+            __w.Write(HttpUtility.JavaScriptStringEncode(Request("AdmitDate")))
             ' This is the last chunk before the form: 14606 + 37004. It must stay directly ahead
             ' of the form render, because the form is written inside the markup it opens.
             Me.WriteUTF8ResourceString(__w, 14606, 37004, True)

@@ -27,8 +27,8 @@ Public Class PageTests
     <Fact>
     Public Sub View_ShowsRequestDefaultsAndQueryLog()
         Site.Exec("INSERT INTO QUERY_LOG (SLNO, REQ_TYPE, QUERY_TYPE, KIND, ASK_TO, QUERY, US_CODE, QDATETIME) VALUES (1, 'S', 'E', 'ASK', 'D', 'Need the CT report', 'INS1', datetime('now'))")
-        Dim html = New Site().Open(Request1 & "R")
-        For Each expected In {">Mr.RAVI KUMAR<", ">Laparoscopic Appendectomy<", ">Dr. Arun Menon<", ">Ward 3 East<", ">IP2001<",
+        Dim html = New Site().Open(Request1 & "R&IpNo=IP2001&DoCode=D01&AdmitDate=2026-12-01")
+        For Each expected In {"'&DoCode=' + 'D01' + '&AdmitDate=' + '2026-12-01'", ">Mr.RAVI KUMAR<", ">Laparoscopic Appendectomy<", ">Dr. Arun Menon<", ">Ward 3 East<", ">IP2001<",
                           ">" & DateTime.Today.AddDays(3).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) & "<", ">" & Today & "<",
                           "value=""arun.menon@hospital.test,nila.nurse@hospital.test,""", "value=""9876543210;""", ">pdf, jpg, jpeg, png<",
                           "selected=""selected"" value=""R""", "Asha Insurance&nbsp;Asked", "Need the CT report"}
@@ -86,8 +86,9 @@ Public Class PageTests
     <Fact>
     Public Sub Notify_MailAloneWithDefaultSubjectAndBody()
         Dim page As New Site()
+        Site.Exec("UPDATE SMS_SETTINGS SET SHAREDPATH = '" & Path.Combine(Site.RepoDir, "var") & "'")
         page.Open(Request2 & "A")
-        Assert.True(Saved(page.PostBack(Site.Fields("op_Status", "R", "txtRemarks", "No", "btSave", "Save", "checkboxSendMail", "on", "hidsubMail", "", "hidtxtBoby", ""))))
+        Assert.True(Saved(page.PostBack(Site.Fields("op_Status", "R", "txtRemarks", "No", "btSave", "Save", "checkboxSendMail", "on", "hidsubMail", "", "hidtxtBoby", ""), "txt_fileupload", "", {})))
         Assert.Equal({"M|sara.paul@hospital.test,nila.nurse@hospital.test,|Approval Status|Your insurance approval request has been Rejected"},
                      Site.Rows("SELECT FLAG || '|' || EMAIL_TO || '|' || EMAIL_SUBJECT || '|' || EMAIL_BODY FROM SEND_MAIL_SMS"))
     End Sub

@@ -97,7 +97,12 @@ Public Class Site
         For Each kv In fields
             content.Add(New StringContent(kv.Value), kv.Key)
         Next
-        If fileField IsNot Nothing Then content.Add(New ByteArrayContent(fileBytes), fileField, fileName)
+        If fileField IsNot Nothing Then
+            ' Written by hand so that, as from a browser, an empty upload control posts filename="".
+            Dim file As New ByteArrayContent(fileBytes)
+            file.Headers.Add("Content-Disposition", "form-data; name=""" & fileField & """; filename=""" & fileName & """")
+            content.Add(file)
+        End If
         Dim response = Client.PostAsync(Url, content).Result
         Html = response.Content.ReadAsStringAsync().Result
         Assert.Equal(HttpStatusCode.OK, response.StatusCode)
