@@ -24,11 +24,11 @@ Public Class NS_DischargeRequest
             LoadDefaultValues()
             QueryLog()
             Me.ViewState("sFileTypes") = ConfigurationManager.AppSettings("DocumentFileTypes")
-            Dim sFt As [String] = Me.ViewState("sFileTypes").ToString()
+            Dim sFt As String = Me.ViewState("sFileTypes").ToString()
             Dim extt() As String = sFt.Split(New Char() {","c})
-            Dim typeNames_ As String = String.Join(", ", extt.ToArray())
-            lbltypeNames.Text = typeNames_
-            lblFileNames2.Text = typeNames_
+            Dim typeNames As String = String.Join(", ", extt)
+            lbltypeNames.Text = typeNames
+            lblFileNames2.Text = typeNames
             hdnFIleTypes.Value = "Upload " & lbltypeNames.Text & " Files"
 
         End If
@@ -572,7 +572,7 @@ Public Class NS_DischargeRequest
                         lblClaim.Value = str_filename
 
                         Me.ViewState("sFileTypes") = ConfigurationManager.AppSettings("DocumentFileTypes")
-                        Dim sFt As [String] = Me.ViewState("sFileTypes").ToString()
+                        Dim sFt As String = Me.ViewState("sFileTypes").ToString()
                         Dim extt() As String = sFt.Split(New Char() {","c})
 
                         Dim Extenstion As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
@@ -620,7 +620,7 @@ Public Class NS_DischargeRequest
                         hdnCheckFileUploaded1.Value = 1
 
                         Me.ViewState("sFileTypes") = ConfigurationManager.AppSettings("DocumentFileTypes")
-                        Dim sFt As [String] = Me.ViewState("sFileTypes").ToString()
+                        Dim sFt As String = Me.ViewState("sFileTypes").ToString()
                         Dim extt() As String = sFt.Split(New Char() {","c})
 
                         Dim Extenstion As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
@@ -767,7 +767,7 @@ Public Class NS_DischargeRequest
                         fs.Close()
                     Finally
                         If (fs IsNot Nothing) Then
-                            DirectCast(fs, IDisposable).Dispose()
+                            fs.Dispose()
                         End If
                     End Try
 
@@ -810,7 +810,6 @@ Public Class NS_DischargeRequest
 
                     End If
                 Catch ex As WebException
-                    Dim response As FtpWebResponse = ex.Response
                     Dim GF As New GenFunction
                     GF.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & _
                                  " , Exception: " & ex.Message & " Exception Path : " & _
