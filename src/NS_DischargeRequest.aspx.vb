@@ -117,7 +117,7 @@ Public Class NS_DischargeRequest
                         End If
                         If Me.checkboxSendMail.Checked = True Then
                             Dim dtDato = New DataTable
-                            dtDato = App.BulkSms()
+                            dtSMS = App.BulkSms()
                             If hidtoMailId.Value = "" Or hidtoMailId.Value = Nothing Then
                                 RunScript("ShowError('Warning','Please provide to mail address');")
                                 Me.toMailId.Focus()
@@ -133,15 +133,15 @@ Public Class NS_DischargeRequest
                                 hidtxtBoby.Value = Me.ViewState("msgContentSur")
                             End If
 
-                            dtSMS = App.GetMailDetailsByProcedureId(Request.QueryString("Slno").ToString(), IM)
+                            dtDato = App.GetMailDetailsByProcedureId(Request.QueryString("Slno").ToString(), IM)
 
                             If hidtxtBoby.Value = "" Or hidtxtBoby.Value = Nothing Then
                                 Me.txtBoby.Text = Me.ViewState("msgContentSur")
                                 hidtxtBoby.Value = Me.ViewState("msgContentSur")
                             End If
-                            If dtDato.Rows.Count > 0 Then
-                                If Not IsDBNull(dtDato.Rows(0)("SHAREDPATH")) AndAlso txt_fileupload.HasFile Then
-                                    txt_fileupload.SaveAs(dtDato.Rows(0)("SHAREDPATH").ToString() & "/" & Me.ViewState("Weburl"))
+                            If dtSMS.Rows.Count > 0 Then
+                                If Not IsDBNull(dtSMS.Rows(0)("SHAREDPATH")) AndAlso txt_fileupload.HasFile Then
+                                    txt_fileupload.SaveAs(dtSMS.Rows(0)("SHAREDPATH").ToString() & "/" & Me.ViewState("Weburl"))
                                 End If
                             End If
                             patId = divLbl_pId.InnerText
@@ -526,10 +526,10 @@ Public Class NS_DischargeRequest
         Dim PhyFileBll As New Cylaza.Sysatro.CAS.Domain.PhyFileBLL
         Dim dt As New DataTable
         Dim str_filename As String
-        Dim filename As String = Server.MapPath(".") & "\..\Documents\Temp\"
-        Dim BayId As String = divLbl_pId.InnerText
-        Dim resulet() As String = BayId.Split(New Char() {"/"c})
-        Dim FaclityId As String
+        Dim tempFolder As String = Server.MapPath(".") & "\..\Documents\Temp\"
+        Dim patientNo As String = divLbl_pId.InnerText
+        Dim patientNoParts() As String = patientNo.Split(New Char() {"/"c})
+        Dim folderName As String
 
 
         If _UploadFlag = "A" Then
@@ -547,7 +547,7 @@ Public Class NS_DischargeRequest
             Patientfolder += "/"
         End If
 
-        FaclityId = Patientfolder + resulet(0).Trim() & "/" & hidFolderName.Value.Trim()
+        folderName = Patientfolder + patientNoParts(0).Trim() & "/" & hidFolderName.Value.Trim()
 
         Dim ClsDbFun As New ClassDbFunctions
         Try
@@ -560,10 +560,10 @@ Public Class NS_DischargeRequest
                         hdnCheckFileUploaded2.Value = 2
                         str_filename = txt_fileupload.FileName
                         hdnClaimFile.Value = txt_fileupload.FileName
-                        Dim _FILExT As String = str_filename
-                        If (_FILExT.Contains(" ") Or _FILExT.Contains("_")) Then
+                        Dim uploadedName As String = str_filename
+                        If (uploadedName.Contains(" ") Or uploadedName.Contains("_")) Then
 
-                            str_filename = _FILExT.Replace(" ", "")
+                            str_filename = uploadedName.Replace(" ", "")
 
                         End If
 
@@ -575,14 +575,14 @@ Public Class NS_DischargeRequest
                         Dim sFt As String = Me.ViewState("sFileTypes").ToString()
                         Dim extt() As String = sFt.Split(New Char() {","c})
 
-                        Dim Extenstion As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
-                        If Extenstion.FirstOrDefault = "" Then
+                        Dim matchingTypes As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
+                        If matchingTypes.FirstOrDefault = "" Then
                             RunScript("ShowError('Warning','Uploaded file type is not allowed');", False)
                             Exit Function
                         End If
 
 
-                        If FileUpload(Me.ViewState("filename"), filename, FaclityId, "PatientDocs/" & resulet(0).Trim() & "/", _UploadFlag) Then
+                        If FileUpload(Me.ViewState("filename"), tempFolder, folderName, "PatientDocs/" & patientNoParts(0).Trim() & "/", _UploadFlag) Then
 
                             RunScript("ShowError('Warning','File uploaded.');", False)
                             Return True
@@ -615,7 +615,7 @@ Public Class NS_DischargeRequest
                         str_filename = claim_fileupload.FileName
                         hdnClaimFile.Value = claim_fileupload.FileName
                         lblFile.Value = str_filename
-                        Dim _FILExT As String = claim_fileupload.FileName
+                        Dim uploadedName As String = claim_fileupload.FileName
                         Dim name As String = claim_fileupload.FileName
                         hdnCheckFileUploaded1.Value = 1
 
@@ -623,13 +623,13 @@ Public Class NS_DischargeRequest
                         Dim sFt As String = Me.ViewState("sFileTypes").ToString()
                         Dim extt() As String = sFt.Split(New Char() {","c})
 
-                        Dim Extenstion As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
-                        If Extenstion.FirstOrDefault = "" Then
+                        Dim matchingTypes As IEnumerable(Of String) = From type In extt Where type.Trim = str_filename.Substring(str_filename.LastIndexOf(".") + 1).Trim And Not type = "" Select type
+                        If matchingTypes.FirstOrDefault = "" Then
                             RunScript("ShowError('Warning','Uploaded file type is not allowed');", False)
                             Exit Function
                         End If
 
-                        If FileUpload(Me.ViewState("filename"), filename, FaclityId, Patientfolder & "/" & resulet(0).Trim() & "/", _UploadFlag) Then
+                        If FileUpload(Me.ViewState("filename"), tempFolder, folderName, Patientfolder & "/" & patientNoParts(0).Trim() & "/", _UploadFlag) Then
 
                             RunScript("ShowError('Warning','File uploaded.');", False)
                             Return True
@@ -706,8 +706,8 @@ Public Class NS_DischargeRequest
         Try
 
             Dim Bll As New Cylaza.Sysatro.CAS.Domain.SettingsBLL()
-            Dim Hsndto As New Cylaza.Sysatro.CAS.Core.HospitalSettingsDto()
-            Hsndto = Bll.GetHospitalSettings()
+            Dim hospitalSettings As New Cylaza.Sysatro.CAS.Core.HospitalSettingsDto()
+            hospitalSettings = Bll.GetHospitalSettings()
             Dim FileNameParts() As String = New String(2) {}
             Dim Fileandextension As String = ""
             Dim ext As String = ""
@@ -715,7 +715,7 @@ Public Class NS_DischargeRequest
             Dim dtSMS = New DataTable
             Dim Weburl As DataTable
             dtSMS = App.BulkSms()
-            If FolderCreate(folderName, Hsndto.FtpUserName, Hsndto.FtpPassword, Hsndto.FtpImagePath, patientfolder) Then
+            If FolderCreate(folderName, hospitalSettings.FtpUserName, hospitalSettings.FtpPassword, hospitalSettings.FtpImagePath, patientfolder) Then
                 i = FileName.LastIndexOf(".")
                 If i > 0 Then
                     FileNameParts(0) = FileName.Substring(0, i)
@@ -750,9 +750,9 @@ Public Class NS_DischargeRequest
 
                 Try
 
-                    Dim request As FtpWebRequest = CType(WebRequest.Create(Hsndto.FtpImagePath.Trim & "/" & folderName & "/" & Fileandextension), FtpWebRequest)
+                    Dim request As FtpWebRequest = CType(WebRequest.Create(hospitalSettings.FtpImagePath.Trim & "/" & folderName & "/" & Fileandextension), FtpWebRequest)
                     request.Method = WebRequestMethods.Ftp.UploadFile
-                    request.Credentials = New NetworkCredential(Hsndto.FtpUserName, Hsndto.FtpPassword)
+                    request.Credentials = New NetworkCredential(hospitalSettings.FtpUserName, hospitalSettings.FtpPassword)
                     request.UsePassive = True
                     request.UseBinary = True
                     request.KeepAlive = False
@@ -1182,8 +1182,8 @@ Public Class NS_DischargeRequest
     Private Sub LoadPatFiles()
         Dim Dt As New DataTable
         Dim SbFileDisplay As New StringBuilder
-        Dim PhyFilesl As New Cylaza.Sysatro.CAS.Domain.PhyFileBLL
-        Dt = PhyFilesl.GetPhyFileCategory("Y", Request("PT_NO"), 0, True, False, "")
+        Dim phyFileBll As New Cylaza.Sysatro.CAS.Domain.PhyFileBLL
+        Dt = phyFileBll.GetPhyFileCategory("Y", Request("PT_NO"), 0, True, False, "")
         If Dt.Rows.Count > 0 Then
             hidphyslno.Value = Dt.Rows(0)("slno").ToString.Trim
             hidFolderName.Value = Dt.Rows(0)("Name").ToString.Trim
